@@ -50,7 +50,7 @@ Partial Class computeForm
 		Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.Label2.Location = New System.Drawing.Point(60, 9)
 		Me.Label2.Name = "Label2"
-		Me.Label2.Size = New System.Drawing.Size(272, 13)
+		Me.Label2.Size = New System.Drawing.Size(272, 20)
 		Me.Label2.TabIndex = 0
 		Me.Label2.Text = "正在初始化..."
 		'
