@@ -49,9 +49,9 @@ Public Class computeForm
             End While
             FS.Close()
 
-            ' Inverting the all-ones start gives standard CRC-32. Hex gives uppercase with no
-            ' leading zeros, e.g. &H00ABCDEF shows as "ABCDEF". An empty file gives "0".
-            Return Hex(Not (dwCrc))
+            ' Inverting the all-ones start gives standard CRC-32. Hex gives uppercase, padded to
+            ' eight digits, e.g. &H00ABCDEF shows as "00ABCDEF". An empty file gives "00000000".
+            Return Hex(Not (dwCrc)).PadLeft(8, "0"c)
         Catch ex As Exception
             ' Any failure, including a missing or unreadable file, yields an empty string that is
             ' shown as the hash.
