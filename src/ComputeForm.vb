@@ -267,10 +267,10 @@ ThreadCancelled:
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim oString As String = Nothing
         For Each item As ListViewItem In ListView1.Items
-            ' Each line is "TYPE: hash" followed by a newline.
+            ' Each line is "TYPE: hash" followed by a newline; the last newline is removed below.
             oString &= (item.Text) & ": " & item.SubItems(1).Text & vbNewLine
         Next
-        oString.Remove(oString.Length - 1, 1)
+        oString = oString.Remove(oString.Length - vbNewLine.Length)
         Clipboard.SetText(oString)
     End Sub
 

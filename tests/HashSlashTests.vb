@@ -131,7 +131,7 @@ Public Class HashSlashTests
         Assert.False(Compute(Hello).Button3.Enabled)
         Dim frm = Compute(Hello, "md5", "crc32")
         frm.Button3.PerformClick()
-        Assert.Equal(String.Concat(Rows(frm).Select(Function(row) row & vbNewLine)), Clipboard.GetText())
+        Assert.Equal(String.Join(vbNewLine, Rows(frm)), Clipboard.GetText())
     End Sub
 
     <Fact>
