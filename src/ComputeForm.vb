@@ -117,114 +117,153 @@ Public Class computeForm
 
 	Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 		Try
-			Label2.Text = "正在初始化..."
-			' Each hash advances the bar twice, once before and once after, so 3 hashes give a
-			' Maximum of 6.
-			ProgressBar1.Maximum = hashes.Count * 2
+			' Controls are touched only on the UI thread, through Invoke; the worker waits for each.
+			Me.Invoke(Sub()
+				Label2.Text = "正在初始化..."
+				' Each hash advances the bar twice, once before and once after, so 3 hashes give a
+				' Maximum of 6.
+				ProgressBar1.Maximum = hashes.Count * 2
+			End Sub)
 
 			If hashes.Contains("md5") Then
 				' Cancellation is seen only between hashes; a hash already running finishes first.
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 MD5..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 MD5..."
+				End Sub)
                 Dim hash As String = checksum(fileToHash, "md5")
-                ListView1.Items.Add("MD5").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("MD5").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("sha1") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 SHA1..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 SHA1..."
+				End Sub)
 				Dim hash As String = checksum(fileToHash, "sha1")
-                ListView1.Items.Add("SHA1").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("SHA1").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("sha256") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 SHA256..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 SHA256..."
+				End Sub)
                 Dim hash As String = checksum(fileToHash, "sha256")
-                ListView1.Items.Add("SHA256").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("SHA256").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("sha384") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 SHA384..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 SHA384..."
+				End Sub)
 				Dim hash As String = checksum(fileToHash, "sha384")
-                ListView1.Items.Add("SHA384").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("SHA384").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("sha512") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-                Label2.Text = "正在计算 SHA512..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 SHA512..."
+				End Sub)
                 Dim hash As String = checksum(fileToHash, "sha512")
-                ListView1.Items.Add("SHA512").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("SHA512").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("ripemd160") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 RIPEMD160..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 RIPEMD160..."
+				End Sub)
                 Dim hash As String = checksum(fileToHash, "ripemd160")
-                ListView1.Items.Add("RIPEMD160").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("RIPEMD160").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
 			If hashes.Contains("crc32") Then
 				If BackgroundWorker1.CancellationPending Then
 					GoTo ThreadCancelled
 				End If
-				ProgressBar1.Value += 1
-				Label2.Text = "正在计算 CRC32..."
+				Me.Invoke(Sub()
+					ProgressBar1.Value += 1
+					Label2.Text = "正在计算 CRC32..."
+				End Sub)
 				Dim hash As String = checksum(fileToHash, "crc32")
-                ListView1.Items.Add("CRC32").SubItems.Add(hash)
-				ProgressBar1.Value += 1
-				Button3.Enabled = True
+				Me.Invoke(Sub()
+					ListView1.Items.Add("CRC32").SubItems.Add(hash)
+					ProgressBar1.Value += 1
+					Button3.Enabled = True
+				End Sub)
 			End If
 
-			Label2.Text = "所有哈希值计算完毕！"
-			' Button1's text doubles as the running flag: "取消" means work is in progress, and the
-			' click and closing handlers test for it.
-			Button1.Text = "关闭"
+			Me.Invoke(Sub()
+				Label2.Text = "所有哈希值计算完毕！"
+				' Button1's text doubles as the running flag: "取消" means work is in progress, and the
+				' click and closing handlers test for it.
+				Button1.Text = "关闭"
+			End Sub)
 
 			Exit Sub
 
 ThreadCancelled:
-			Label2.Text = "已取消"
-			Button1.Text = "关闭"
-			ProgressBar1.Value = ProgressBar1.Maximum
-			' doClose is set only after the user confirms in FormClosing, so the close waits until
-			' the worker reaches this point.
-			If doClose = True Then
-				Me.Close()
-			End If
+			Me.Invoke(Sub()
+				Label2.Text = "已取消"
+				Button1.Text = "关闭"
+				ProgressBar1.Value = ProgressBar1.Maximum
+				' doClose is set only after the user confirms in FormClosing, so the close waits until
+				' the worker reaches this point.
+				If doClose = True Then
+					Me.Close()
+				End If
+			End Sub)
 		Catch ex As Exception
-
+			' An error, such as an unreadable file, ends the work and is shown in the status.
+			Me.Invoke(Sub()
+				Label2.Text = "出错：" & ex.Message
+				Button1.Text = "关闭"
+			End Sub)
 		End Try
 	End Sub
 
@@ -257,10 +296,13 @@ ThreadCancelled:
 
 	Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 		BackgroundWorker1.Dispose()
+		' After a Yes in FormClosing the window closes however the work ended: cancelled, finished or failed.
+		If doClose = True Then Me.Close()
 	End Sub
 
-	Private Sub computeForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		' Hashing starts as soon as the form loads.
+	Private Sub computeForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+		' Hashing starts as soon as the form is shown. Under Mono, Load comes before the window's
+		' thread is recorded, so an Invoke made that early would run on the worker's thread.
 		BackgroundWorker1.RunWorkerAsync()
 	End Sub
 

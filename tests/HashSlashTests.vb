@@ -95,6 +95,8 @@ Public Class HashSlashTests
 
     <Fact>
     Public Sub ComputeListsEachChosenHash()
+        ' As under a debugger, a control touched from the worker's thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim frm = Compute(Hello, Digests.Keys.ToArray())
         Assert.Equal("hello.txt", frm.Text)
         Assert.Equal("所有哈希值计算完毕！", frm.Label2.Text)
@@ -104,6 +106,10 @@ Public Class HashSlashTests
         frm = Compute(Hello)
         Assert.Equal("所有哈希值计算完毕！", frm.Label2.Text)
         Assert.Empty(Rows(frm))
+
+        frm = Compute(Path.Combine(Folder, "missing"), "md5")
+        Assert.Equal("关闭", frm.Button1.Text)
+        Assert.StartsWith("出错：", frm.Label2.Text)
     End Sub
 
     <Fact>
@@ -164,6 +170,13 @@ Public Class HashSlashTests
         Assert.False(frm.IsDisposed)
         Assert.True(PumpUntil(Function() frm.IsDisposed))
         Assert.Equal("已取消", frm.Label2.Text)
+
+        ' Yes while the last hash runs closes the window once it is done.
+        frm = Open(Big, "ripemd160")
+        PumpUntil(Function() frm.Label2.Text = "正在计算 RIPEMD160...")
+        Answer(True)
+        frm.Close()
+        Assert.True(PumpUntil(Function() frm.IsDisposed))
     End Sub
 
 End Class
