@@ -81,8 +81,7 @@ Public Class computeForm
             ElseIf hashType = "ripemd160" Then
                 reader = New RIPEMD160Managed()
             End If
-            Dim hash As Byte() = reader.ComputeHash(fs)
-            Return ByteArrayToString(hash)
+            Return ByteArrayToString(reader.ComputeHash(fs))
         End Using
 	End Function
 
@@ -99,8 +98,7 @@ Public Class computeForm
 		Try
 			InitializeComponent()
 			fileToHash = filename
-			Dim titleText As String = Path.GetFileName(filename)
-			Me.Text = titleText
+			Me.Text = Path.GetFileName(filename)
 			hashes = hashesToCompute
 		Catch ex As Exception
 
