@@ -1,6 +1,3 @@
-Imports System.IO
-Imports HashSlash
-
 Public Class HashSlashTests
     Implements IDisposable
 
