@@ -250,11 +250,6 @@ ThreadCancelled:
 				Label2.Text = "已取消"
 				Button1.Text = "关闭"
 				ProgressBar1.Value = ProgressBar1.Maximum
-				' doClose is set only after the user confirms in FormClosing, so the close waits until
-				' the worker reaches this point.
-				If doClose = True Then
-					Me.Close()
-				End If
 			End Sub)
 		Catch ex As Exception
 			' An error, such as an unreadable file, ends the work and is shown in the status.
@@ -294,7 +289,8 @@ ThreadCancelled:
 
 	Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 		BackgroundWorker1.Dispose()
-		' After a Yes in FormClosing the window closes however the work ended: cancelled, finished or failed.
+		' doClose is set only after the user confirms in FormClosing, so the close waits until the
+		' worker stops, however the work ended: cancelled, finished or failed.
 		If doClose = True Then Me.Close()
 	End Sub
 
